@@ -1,0 +1,34 @@
+Imports NUnit.Framework
+
+Namespace NUnit.MathToolsTest
+
+    <TestFixture()> Public Class SimpleVBTest
+
+        Private fValue1 As Integer
+        Private fValue2 As Integer
+
+        ''' <summary>
+        ''' Covers the clamps: a zero dividend, a dividend over 100 capped to 100, and a zero
+        ''' divisor treated as 1.
+        ''' </summary>
+        <Test()> Public Sub TestCalcPercent()
+
+            Dim dividend As Integer = 0
+            Dim divisor As Integer = 100
+
+            Assert.AreEqual("0%", MathTools.CalcPercent(dividend, divisor))
+
+            dividend = 101
+            Assert.AreEqual("100%", MathTools.CalcPercent(dividend, divisor))
+
+            dividend = 1
+            divisor = 0
+            ' The divisor becomes 1, so 1 / 1 * 100 gives "100%".
+            Assert.AreEqual("100%", MathTools.CalcPercent(dividend, divisor))
+
+
+        End Sub
+
+    End Class
+
+End Namespace

@@ -54,7 +54,7 @@ Public Class BrowserTools
         Dim regKeyOpenAllLinks As RegistryKey = regKeyMenuExt.CreateSubKey(name)
 
         regKeyOpenAllLinks.SetValue("", scriptPath)
-        regKeyOpenAllLinks.SetValue("context", menuOption)
+        regKeyOpenAllLinks.SetValue("context", CInt(menuOption))
 
     End Function
 

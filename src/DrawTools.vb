@@ -15,8 +15,8 @@ Public Class DrawTools
         Dim rect As New Rectangle( _
                  CInt(g.VisibleClipBounds.X), _
                  CInt(g.VisibleClipBounds.Y), _
-                 CInt(g.VisibleClipBounds.Width), _
-                 CInt(g.VisibleClipBounds.Height) _
+                 CInt(g.VisibleClipBounds.Width) - 1, _
+                 CInt(g.VisibleClipBounds.Height) - 1 _
               )
 
 

@@ -44,7 +44,7 @@ Public Class FileTools
         Dim recycledDir As String = "c:\\Recycled\"
         Try
 
-            File.Copy(path, recycledDir)
+            File.Copy(path, recycledDir & System.IO.Path.GetFileName(path))
         Catch ex As Exception
 
         Finally
@@ -257,7 +257,7 @@ Public Class FileTools
 
     Public Shared Function MoveFileToRecycled(ByVal path As String) As Boolean
         Try
-            System.IO.File.Move(path, "C:\Recycled")
+            System.IO.File.Move(path, "C:\Recycled\" & System.IO.Path.GetFileName(path))
         Catch ex As Exception
             MsgBox(ex.ToString, MsgBoxStyle.OkOnly)
             Return False
@@ -284,6 +284,11 @@ Public Class FileTools
     End Function
 
     Public Shared Function MakeExtensionList(ByVal str As String)
-
+        Dim list As New ArrayList
+        Dim extension As String
+        For Each extension In str.Split(";")
+            list.Add(extension.Trim)
+        Next
+        Return list
     End Function
 End Class

@@ -12,7 +12,7 @@ Public Class SystemTools
 
         Dim mdata As IDataObject
         mdata = Clipboard.GetDataObject()
-        If mdata.GetDataPresent(DataFormats.Text) Then
+        If Not mdata Is Nothing AndAlso mdata.GetDataPresent(DataFormats.Text) Then
             Return mdata.GetData(DataFormats.Text)
         End If
         Return Nothing

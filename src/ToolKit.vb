@@ -36,7 +36,7 @@ Public Class TextTools
             Dim newstr As String = text
             ' The backslash must stay first, or the backslashes added for later signs would be
             ' escaped again.
-            regularSign = ("\{}()[].*+-|$^")
+            regularSign = ("\{}()[].*+-|$^?")
             For i = 0 To regularSign.Length - 1
                 newstr = newstr.Replace(regularSign.Chars(i), "\" & regularSign.Chars(i))
             Next

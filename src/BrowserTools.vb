@@ -36,6 +36,7 @@ Public Class BrowserTools
         Dim regKeyCmdMapping As RegistryKey = regKeyExtensions.OpenSubKey("CmdMapping", True)
         Dim nextId As Integer = CInt(regKeyCmdMapping.GetValue("NextId", 0))
         regKeyCmdMapping.SetValue(GUID, nextId)
+        regKeyCmdMapping.Close()
     End Function
 
     Public Function Text_function()
@@ -55,6 +56,8 @@ Public Class BrowserTools
 
         regKeyOpenAllLinks.SetValue("", scriptPath)
         regKeyOpenAllLinks.SetValue("context", CInt(menuOption))
+        regKeyOpenAllLinks.Close()
+        regKeyMenuExt.Close()
 
     End Function
 
@@ -71,6 +74,7 @@ Public Class BrowserTools
         regKeyToolbarIcon.SetValue("Default Visible", "yes")
         regKeyToolbarIcon.SetValue("Clsid", "")
         regKeyToolbarIcon.SetValue("Script", "")
+        regKeyToolbarIcon.Close()
 
     End Function
 

@@ -21,6 +21,7 @@ Public Class DrawTools
 
 
         g.DrawRectangle(pen, rect)
+        pen.Dispose()
 
     End Sub
 

@@ -45,11 +45,8 @@ Public Class FileTools
         Try
 
             File.Copy(path, recycledDir & System.IO.Path.GetFileName(path))
-        Catch ex As Exception
-
-        Finally
-            ' Runs in Finally, so the file is deleted even when the copy fails.
             File.Delete(path)
+        Catch ex As Exception
 
         End Try
 
@@ -99,7 +96,7 @@ Public Class FileTools
             While Not tempLine Is Nothing
                 tempLine = sr.ReadLine()
                 If Not (tempLine Is Nothing) And (tempLine <> "") Then
-                    If tempLine.Trim.Chars(0) <> "#" Then
+                    If Not tempLine.Trim.StartsWith("#") Then
                         tempArray2 = tempLine.Split("=")
                         If tempArray2.Length >= 2 Then
 
@@ -177,7 +174,7 @@ Public Class FileTools
             While Not tempLine Is Nothing
                 tempLine = sr.ReadLine()
                 If Not (tempLine Is Nothing) And (tempLine <> "") Then
-                    If tempLine.Trim.Chars(0) <> "#" Then
+                    If Not tempLine.Trim.StartsWith("#") Then
                         tempArray2 = tempLine.Split("=")
                         If tempArray2.Length >= 2 Then
 

@@ -1,7 +1,7 @@
 Public Class MathTools
     Public Shared Function CalcPercent(ByVal dividend As Integer, ByVal divisor As Integer) As String
-        If dividend > 100 Then
-            dividend = 100
+        If divisor > 0 AndAlso dividend > divisor Then
+            dividend = divisor
         End If
         If divisor <= 0 Then
             divisor = 1

@@ -14,8 +14,8 @@ End Class
 Public Class TextTools
 
     ''' <summary>
-    ''' Drops the last length characters, e.g. ("report.txt", 4) gives "report". A null or empty str
-    ''' gives "".
+    ''' Drops the last length characters, e.g. ("report.txt", 4) gives "report". A null or empty str,
+    ''' or one shorter than length, gives "".
     ''' </summary>
     Public Shared Function CutStringTail(ByVal str As String, ByVal length As Integer) As String
         If str Is Nothing Or str = "" Then
@@ -24,6 +24,7 @@ Public Class TextTools
         If str.Length >= length Then
             Return str.Substring(0, str.Length - length)
         End If
+        Return ""
     End Function
 
     Public Class TextFormater

@@ -51,7 +51,7 @@ Namespace NUnit.FileToolsTest
         End Sub
 
         <Test()> Public Sub TestReadTxtFileTo2DArray()
-            File.WriteAllLines("a.txt", New String() {"# 注释=1", "", "no pair", "名字=张三", "url=a=b"}, gb2312)
+            File.WriteAllLines("a.txt", New String() {"# 注释=1", "", "   ", "no pair", "名字=张三", "url=a=b"}, gb2312)
             Dim list As ArrayList = FileTools.ReadTxtFileTo2DArray("a.txt")
             Assert.AreEqual(2, list.Count)
             Assert.AreEqual(New String() {"名字", "张三"}, list(0))
@@ -67,7 +67,7 @@ Namespace NUnit.FileToolsTest
         End Sub
 
         <Test()> Public Sub TestReadTxtFileToHashTable()
-            File.WriteAllLines("a.txt", New String() {"#注释=1", " 名字 = 张三 "}, gb2312)
+            File.WriteAllLines("a.txt", New String() {"#注释=1", "   ", " 名字 = 张三 "}, gb2312)
             Dim table As Hashtable = FileTools.ReadTxtFileToHashTable("a.txt", "gb2312")
             Assert.AreEqual(1, table.Count)
             Assert.AreEqual("张三", table("名字"))
@@ -107,6 +107,10 @@ Namespace NUnit.FileToolsTest
                 Assert.IsFalse(File.Exists(name))
                 Assert.AreEqual(name, File.ReadAllText("c:\\Recycled\" & name))
             Next
+            ' a.txt is already in the recycled folder, so the copy fails and the file stays.
+            File.WriteAllText("a.txt", "new")
+            FileTools.SentFileToRecycleBin("a.txt")
+            Assert.AreEqual("new", File.ReadAllText("a.txt"))
         End Sub
 
         <Test()> Public Sub TestMoveFileToRecycled()

@@ -8,7 +8,7 @@ Namespace NUnit.MathToolsTest
         Private fValue2 As Integer
 
         ''' <summary>
-        ''' Covers the clamps: a zero dividend, a dividend over 100 capped to 100, and a zero
+        ''' Covers the clamps: a zero dividend, a dividend over the divisor capped to it, and a zero
         ''' divisor treated as 1.
         ''' </summary>
         <Test()> Public Sub TestCalcPercent()
@@ -20,6 +20,7 @@ Namespace NUnit.MathToolsTest
 
             dividend = 101
             Assert.AreEqual("100%", MathTools.CalcPercent(dividend, divisor))
+            Assert.AreEqual("50%", MathTools.CalcPercent(500, 1000))
 
             dividend = 1
             divisor = 0

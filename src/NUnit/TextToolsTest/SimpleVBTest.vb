@@ -9,6 +9,7 @@ Namespace NUnit.TextToolsTest
             Assert.AreEqual("report", TextTools.CutStringTail("report.txt", 4))
             Assert.AreEqual("", TextTools.CutStringTail(Nothing, 4))
             Assert.AreEqual("", TextTools.CutStringTail("", 4))
+            Assert.AreEqual("", TextTools.CutStringTail("ab", 4))
         End Sub
 
         <Test()> Public Sub TestUnRegEx()

@@ -15,8 +15,7 @@ Public Class FileTools
 
         Dim reader As New StreamReader(path, System.Text.Encoding.Unicode)
         Dim list As New ArrayList
-        Dim eachString As String = ""
-        eachString = reader.ReadLine()
+        Dim eachString As String = reader.ReadLine()
 
         While Not eachString Is Nothing
 
@@ -60,13 +59,10 @@ Public Class FileTools
 
         Dim sr As StreamReader
 
-        Dim tempString As String = ""
-
 
         Try
             sr = New StreamReader(path, System.Text.Encoding.GetEncoding("gb2312"))
-            tempString = sr.ReadToEnd
-            Return tempString.Split("\")
+            Return sr.ReadToEnd.Split("\")
         Catch ex As Exception
             MsgBox(ex.ToString, MsgBoxStyle.OkOnly, "Read File Error!")
             Return Nothing
@@ -87,7 +83,7 @@ Public Class FileTools
         Dim sr As StreamReader
 
         Dim tempLine As String = ""
-        Dim tempArray2 As String()
+        Dim pair As String()
         Dim result As New ArrayList
         Try
             sr = New StreamReader(path, System.Text.Encoding.GetEncoding("gb2312"))
@@ -97,10 +93,10 @@ Public Class FileTools
                 tempLine = sr.ReadLine()
                 If Not (tempLine Is Nothing) And (tempLine <> "") Then
                     If Not tempLine.Trim.StartsWith("#") Then
-                        tempArray2 = tempLine.Split("=")
-                        If tempArray2.Length >= 2 Then
+                        pair = tempLine.Split("=")
+                        If pair.Length >= 2 Then
 
-                            result.Add(tempArray2)
+                            result.Add(pair)
                         End If
 
                     End If
@@ -128,17 +124,16 @@ Public Class FileTools
         Dim sw As StreamWriter
 
         Dim tempLine As String = ""
-        Dim tempArray2 As String()
-        Dim result As New ArrayList
+        Dim pair As String()
 
         Try
             sw = New StreamWriter(path, False, System.Text.Encoding.GetEncoding("gb2312"))
-            For Each tempArray2 In list
+            For Each pair In list
 
 
-                If tempArray2.Length >= 2 Then
+                If pair.Length >= 2 Then
 
-                    tempLine = tempArray2(0) + "=" + tempArray2(1)
+                    tempLine = pair(0) + "=" + pair(1)
                     sw.WriteLine(tempLine)
                 End If
 
@@ -166,8 +161,7 @@ Public Class FileTools
         Dim sr As StreamReader
         Dim resultTable As New Hashtable
         Dim tempLine As String = ""
-        Dim tempArray2 As String()
-        tempLine = ""
+        Dim pair As String()
         Try
             sr = New StreamReader(path, System.Text.Encoding.GetEncoding(textEncoding))
 
@@ -175,10 +169,10 @@ Public Class FileTools
                 tempLine = sr.ReadLine()
                 If Not (tempLine Is Nothing) And (tempLine <> "") Then
                     If Not tempLine.Trim.StartsWith("#") Then
-                        tempArray2 = tempLine.Split("=")
-                        If tempArray2.Length >= 2 Then
+                        pair = tempLine.Split("=")
+                        If pair.Length >= 2 Then
 
-                            resultTable.Add(tempArray2(0).Trim, tempArray2(1).Trim)
+                            resultTable.Add(pair(0).Trim, pair(1).Trim)
                         End If
 
                     End If
@@ -218,8 +212,7 @@ Public Class FileTools
     ''' first dot is kept, so "a.tar.gz" gives "a". Other types return Nothing.
     ''' </summary>
     Public Shared Function GetFileName(ByVal path As String, ByVal nameType As String) As String
-        Dim str As String = path
-        Dim arr As String() = str.Split("\")
+        Dim arr As String() = path.Split("\")
 
         If nameType = FILE_NAME_TYPE_FULL Then
             Return arr(arr.Length - 1)

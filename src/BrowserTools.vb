@@ -52,11 +52,11 @@ Public Class BrowserTools
     Public Function CreateIEMenuExItem(ByVal name As String, ByVal scriptPath As String, ByVal menuOption As IEMenuCondition)
 
         Dim regKeyMenuExt As RegistryKey = regKeyIE.OpenSubKey("MenuExt", True)
-        Dim regKeyOpenAllLinks As RegistryKey = regKeyMenuExt.CreateSubKey(name)
+        Dim regKeyMenuItem As RegistryKey = regKeyMenuExt.CreateSubKey(name)
 
-        regKeyOpenAllLinks.SetValue("", scriptPath)
-        regKeyOpenAllLinks.SetValue("context", CInt(menuOption))
-        regKeyOpenAllLinks.Close()
+        regKeyMenuItem.SetValue("", scriptPath)
+        regKeyMenuItem.SetValue("context", CInt(menuOption))
+        regKeyMenuItem.Close()
         regKeyMenuExt.Close()
 
     End Function

@@ -6,9 +6,6 @@ Namespace NUnit.FileToolsTest
 
     <TestFixture()> Public Class SimpleVBTest
 
-        Private fValue1 As Integer
-        Private fValue2 As Integer
-
         Private oldDirectory As String
         Private gb2312 As Encoding = Encoding.GetEncoding("gb2312")
 

@@ -4,9 +4,6 @@ Namespace NUnit.MathToolsTest
 
     <TestFixture()> Public Class SimpleVBTest
 
-        Private fValue1 As Integer
-        Private fValue2 As Integer
-
         ''' <summary>
         ''' Covers the clamps: a zero dividend, a dividend over the divisor capped to it, and a zero
         ''' divisor treated as 1.
